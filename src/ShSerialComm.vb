@@ -1,5 +1,6 @@
 Imports System.IO.Ports
 Imports System.IO
+Namespace ShPort
 Public Class ShSerialComm
     Implements IDisposable
     Public PortName As String      'ポート名
@@ -165,3 +166,4 @@ Public Class ShSerialComm
     End Sub
 
 End Class
+End Namespace
