@@ -36,9 +36,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job2_AutomaticSearchChoosesTheFtdiPort()
-        ShowForm()
-        oForm.Check_Auto.Checked = True
-        PumpUntil(Function() oForm.Button_Start.Enabled)
+        AutoSearch(ShowForm())
         Assert.Equal("COM3(USB Serial Port)", oForm.Combo_Port.SelectedItem)
         Assert.True(oForm.Tool_Debug.Enabled)
     End Sub
