@@ -348,8 +348,7 @@ Public Class GarmeLix
             isResult = ComPort.ComByteSend(sSend, sReadData, iComNo, iLen)
 
             ' The reply echoes the command letter in lower case, w for W and v for V, and is read
-            ' up to the first CR. If neither letter is present, iCom1 stays 0 and Mid$ throws, so
-            ' the Catch returns False.
+            ' up to the first CR. If neither letter is present, Label1 is left as it is.
             If sReadData.Contains("w") Then
                 iCom1 = sReadData.IndexOf("w")
                 iCom2 = sReadData.IndexOf(ControlChars.Cr)
@@ -360,10 +359,12 @@ Public Class GarmeLix
                 sCom = "バージョン："
             End If
 
-            sResData = Mid$(sReadData, iCom1, iCom2 - 2)
+            If sCom <> Nothing Then
+                sResData = Mid$(sReadData, iCom1 + 1, iCom2 - iCom1 - 1)
 
-            sResData = sResData
-            Label1.Text = (sCom & sResData)
+                sResData = sResData
+                Label1.Text = (sCom & sResData)
+            End If
             'コマンドレスポンス：v2.0
             'コマンドレスポンス：v00
 
@@ -383,6 +384,7 @@ GoForRet:
                 Else
                 End If
                 If isResult = False Then GoTo GoForRet
+                bRespons = True
             Else
                 bRespons = True
             End If
@@ -445,6 +447,8 @@ GoForRet:
         End If
 
         bRes = SendCom(sSend)
+        ' A SendCom that fails has already shown its message and closed the form.
+        If Not bRes Then Exit Sub
         Try
             ' bResult is still False here, so the frame built by SendCom is always sent a second
             ' time. It is retried until it succeeds or iResult is 10.
@@ -555,6 +559,7 @@ GoForRet:
 
         Dim bRes As Boolean
         bTComm2 = True
+        bTComm1 = False
         Dim iNo As Integer
         sIndex = Combo_Port.SelectedItem
         iNo = sIndex.IndexOf("(")
@@ -607,7 +612,8 @@ GoForRet:
         bRes = SendCom(sSend)
 
 
-        ' bTComm1 is tested first, so starting test 2 while test 1 runs keeps the sweep rising.
+        ' bTComm1 is tested first. Menu_Test2_Click clears it, so test 2 started while test 1 runs
+        ' turns the sweep down.
         If bTComm1 = True Then
             ' A step of 5 divides 255 exactly in 51 steps, so the sweep lands on FF or 0, and a
             ' full sweep is about 2.5 s. A step that does not divide 255 would overshoot, and

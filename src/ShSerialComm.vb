@@ -75,7 +75,7 @@ Public Class ShSerialComm
         Dim crPosition As Integer
         Do
             Try
-                Port.Write(SendData, 0, SendData.Length)
+                If ReadPos = 0 Then Port.Write(SendData, 0, SendData.Length)
                 ' Gives the device 100 ms to answer before reading.
                 Threading.Thread.Sleep(100)
                 Port.ReadTimeout = 0 '読み込みに関するタイムアウトを設定
@@ -85,7 +85,7 @@ Public Class ShSerialComm
                 ' ReadPos + StringLen must not exceed the 101-byte buffer. Otherwise Read throws,
                 ' and that counts as a failed attempt, the same as a timeout.
                 readCount = Port.Read(ByteBuf, ReadPos, ReadSize)
-                readCount = readCount
+                readCount += ReadPos
             Catch ex As Exception
                 TimeOver = True
                 ErrCount += 1
@@ -94,15 +94,15 @@ Public Class ShSerialComm
                 End If
                 Exit Do
             End Try
-            ReadPos += readCount
-        Loop While ReadPos < readCount
+            ReadPos = readCount
+        Loop While ReadPos < ReadSize
         If TimeOver = False Then '通信にタイムアウトでなければ
             ReadPos = 0
             ' The whole buffer is decoded, so unused zero bytes become trailing NUL characters.
             ' Cutting at the first CR drops them.
             strRead = System.Text.Encoding.GetEncoding(932).GetString(ByteBuf)
-            ' A short read is not parsed. The function returns False and StrReadData keeps its
-            ' previous value.
+            ' A reply longer than StringLen is not parsed. The function returns False and StrReadData
+            ' keeps its previous value.
             If readCount = StringLen Then
                 ' If neither "w" nor "v" is present, crPosition stays 0 and only the first
                 ' character is kept.

@@ -73,6 +73,15 @@ Public Class PortPeer
         End SyncLock
     End Function
 
+    ' What the port sent to STDIO, up to and including the next CR.
+    Public Function Heard() As String
+        Dim sFrame As String = ""
+        Do
+            sFrame &= Chr(oProcess.StandardOutput.BaseStream.ReadByte())
+        Loop Until sFrame.EndsWith(vbCr)
+        Return sFrame
+    End Function
+
     Public Sub Answer(ByVal sReply As String)
         Dim bReply As Byte() = Text.Encoding.ASCII.GetBytes(sReply)
         oProcess.StandardInput.BaseStream.Write(bReply, 0, bReply.Length)

@@ -59,7 +59,7 @@ Public Class JobTests
         oForm.Button_Start.PerformClick()
         PumpUntil(Function() oSupply.Lines().Length >= 2)
         Assert.Equal(New String() {sOff, sOff}, oSupply.Lines())
-        Assert.Equal("コマンドレスポンス：0w0000000000", oForm.Label1.Text)
+        Assert.Equal("コマンドレスポンス：w0000000000", oForm.Label1.Text)
         Dim oPort As SerialPort = GarmeLix.ComPort.Port
         Assert.Equal("COM3 57600 8 None One", String.Join(" ", oPort.PortName, oPort.BaudRate, oPort.DataBits, oPort.Parity, oPort.StopBits))
         Assert.True(oPort.IsOpen)
@@ -86,18 +86,21 @@ Public Class JobTests
         oSupply = PortPeer.Supply()
         AutoSearch(ShowForm())
         ' Timer_Test keeps the message queue busy, so the test ends each sweep from its Tick.
-        Dim sStop As String = "1CH ON 0A / 2CH ON 0A"
+        ' テストモード2 is chosen once while テストモード1 runs.
+        Dim bTest2 As Boolean
         AddHandler oForm.Timer_Test.Tick, Sub()
-                                              If oSupply.Lines().Contains(sStop) Then oForm.Menu_TestEnd.PerformClick()
+                                              If oSupply.Lines().Contains("1CH ON F5 / 2CH ON F5") Then
+                                                  oForm.Menu_TestEnd.PerformClick()
+                                              ElseIf Not bTest2 AndAlso oSupply.Lines().Contains("1CH ON 0A / 2CH ON 0A") Then
+                                                  bTest2 = True
+                                                  oForm.Menu_Test2.PerformClick()
+                                              End If
                                           End Sub
         oForm.Menu_Test1.PerformClick()
         PumpUntil(Function() Not oForm.Timer_Test.Enabled)
         Assert.False(GarmeLix.ComPort.Port.IsOpen)
-        Assert.Equal(Array.IndexOf(oSupply.Lines(), "1CH ON 05 / 2CH ON 05") + 1, Array.IndexOf(oSupply.Lines(), sStop))
-        sStop = "1CH ON F5 / 2CH ON F5"
-        oForm.Menu_Test2.PerformClick()
-        PumpUntil(Function() Not oForm.Timer_Test.Enabled)
-        Assert.Equal(Array.IndexOf(oSupply.Lines(), "1CH ON FA / 2CH ON FA") + 1, Array.IndexOf(oSupply.Lines(), sStop))
+        Assert.Equal(Array.IndexOf(oSupply.Lines(), "1CH ON 05 / 2CH ON 05") + 1, Array.IndexOf(oSupply.Lines(), "1CH ON 0A / 2CH ON 0A"))
+        Assert.Equal(Array.IndexOf(oSupply.Lines(), "1CH ON FA / 2CH ON FA") + 1, Array.IndexOf(oSupply.Lines(), "1CH ON F5 / 2CH ON F5"))
     End Sub
 
     <Fact>
@@ -105,7 +108,7 @@ Public Class JobTests
         oSupply = PortPeer.Supply()
         AutoSearch(ShowForm())
         oForm.Menu_Ver.PerformClick()
-        Assert.Equal("バージョン：0v1.00      ", oForm.Label1.Text)
+        Assert.Equal("バージョン：v1.00      ", oForm.Label1.Text)
         Assert.Empty(oSupply.Lines())
         Dim sFrame As String = Nothing
         oForm.SendCom(sFrame)

@@ -5,26 +5,40 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ComByteSendTakesOnlyAWholeReplyAndCountsMissingOnes()
+    Public Sub RepliesAreTakenWholeAndAMissedOneIsSentAgain()
         Dim sFrame As String = Chr(2) & "0W1C80000000" & Chr(3) & vbCr
         Dim sReply As String = Chr(2) & "0w1C80000000" & Chr(3) & vbCr
         Dim sRead As String = "old"
+        Dim sSent As String = Nothing
         Dim iErr As Integer = 3
         Dim bOK As Boolean
-        Using oPeer As New PortPeer("COM9", "STDIO"), oCom As New ShPort.ShSerialComm("COM9", 57600, 0, 8, 1, 0, vbCr)
+        Using oPeer As New PortPeer("COM9", "STDIO"), oCom As New ShPort.ShSerialComm("COM9", 57600, 0, 8, 1, 0, vbCr), oForm As New GarmeLix()
             oCom.Comm(bOK)
             Assert.True(bOK)
+            GarmeLix.ComPort = oCom
+            Dim oAnswer As Task = Task.Run(Sub()
+                                               oPeer.Heard()
+                                               oPeer.Heard()
+                                               oPeer.Answer(sReply)
+                                           End Sub)
+            Assert.True(oForm.SendCom(sSent))
+            oAnswer.Wait()
+
             oPeer.Answer(sReply)
             Assert.True(oCom.ComByteSend(sFrame, sRead, 15, iErr))
             Assert.Equal(sReply, sRead)
             Assert.Equal(0, iErr)
 
             oPeer.Answer(sReply.Substring(0, 7))
+            Task.Run(Sub()
+                         Thread.Sleep(300)
+                         oPeer.Answer(sReply.Substring(7))
+                     End Sub)
             sRead = "old"
-            Assert.False(oCom.ComByteSend(sFrame, sRead, 15, iErr))
-            Assert.Equal("old", sRead)
-            Assert.Equal(0, iErr)
+            Assert.True(oCom.ComByteSend(sFrame, sRead, 15, iErr))
+            Assert.Equal(sReply, sRead)
 
+            oPeer.Answer(sReply.Substring(0, 7))
             Assert.False(oCom.ComByteSend(sFrame, sRead, 15, iErr))
             Assert.Equal("", sRead)
             Assert.Equal(1, iErr)
