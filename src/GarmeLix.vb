@@ -154,11 +154,8 @@ Public Class GarmeLix
 
     '-----処理開始
     Private Sub Background_Count_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles Background_Count.DoWork
-        Dim iCount As Integer = 0
         Dim iTime As Integer
-        Dim ports() As String = System.IO.Ports.SerialPort.GetPortNames()
         Dim stpClock As System.Diagnostics.Stopwatch
-        Dim stpClock2 As System.Diagnostics.Stopwatch = New Stopwatch
 
         stpClock = New System.Diagnostics.Stopwatch
         stpClock.Reset()
@@ -166,7 +163,6 @@ Public Class GarmeLix
         Do
             'デバイスマネージャー情報
             iTime = stpClock.ElapsedMilliseconds
-            iTime = iTime
 
             ' In VB a string equals Nothing when it is "" too, so an empty entry counts as not
             ' found. The loop waits until sData(iPort) in manual mode, or sCombPort in auto mode,
@@ -362,7 +358,6 @@ Public Class GarmeLix
             If sCom <> Nothing Then
                 sResData = Mid$(sReadData, iCom1 + 1, iCom2 - iCom1 - 1)
 
-                sResData = sResData
                 Label1.Text = (sCom & sResData)
             End If
             'コマンドレスポンス：v2.0
@@ -398,7 +393,6 @@ GoForRet:
         Dim isResult As Boolean
         Dim bResult As Boolean
         Dim iResult As Integer
-        Dim ports() As String = System.IO.Ports.SerialPort.GetPortNames()
         Dim iNo As Integer
         Dim iComNo As Integer = 15
 
@@ -415,7 +409,6 @@ GoForRet:
         ' item with no "(" gives -1 to Mid$, which throws outside any Try.
         iNo = sIndex.IndexOf("(")
         sIndex = Mid$(sIndex, 1, iNo)
-        sIndex = sIndex
         'ポート設定
         '確認用
 
@@ -455,7 +448,6 @@ GoForRet:
             If Not bResult Then
 GoForRet:
                 bResult = ComPort.ComByteSend(sSend, sReadData, iComNo, iResult)
-                Dim str As String = sSend
 
                 If iResult = 10 Then
                     MsgBox("5:通信に失敗しました。" & vbCr & "ポートが誤っている可能性があります。ポートを確認後、正しければ電源ケーブルを挿し直して下さい。", MsgBoxStyle.Critical)
@@ -516,7 +508,6 @@ GoForRet:
         sIndex = Combo_Port.SelectedItem
         iNo = sIndex.IndexOf("(")
         sIndex = Mid$(sIndex, 1, iNo)
-        sIndex = sIndex
         'ポート設定
         '確認用
         '------
@@ -564,7 +555,6 @@ GoForRet:
         sIndex = Combo_Port.SelectedItem
         iNo = sIndex.IndexOf("(")
         sIndex = Mid$(sIndex, 1, iNo)
-        sIndex = sIndex
         'ポート設定
         '確認用
         '------
@@ -657,7 +647,6 @@ GoForRet:
     Private Sub Menu_Ver_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_Ver.Click
         Dim isResult As Boolean
         Dim bResult As Boolean
-        Dim ports() As String = System.IO.Ports.SerialPort.GetPortNames()
         Dim iNo As Integer
         Dim iComNo As Integer = 15
 
@@ -674,7 +663,6 @@ GoForRet:
         sIndex = Combo_Port.SelectedItem
         iNo = sIndex.IndexOf("(")
         sIndex = Mid$(sIndex, 1, iNo)
-        sIndex = sIndex
         'ポート設定
         '確認用
         '------

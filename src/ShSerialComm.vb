@@ -34,7 +34,7 @@ Public Class ShSerialComm
                 Port.DataBits = DataBits
                 Port.StopBits = CType(StopBits, System.IO.Ports.StopBits)
                 Port.Handshake = CType(Handshake, System.IO.Ports.Handshake)
-                Port.NewLine = "" + vbCr
+                Port.NewLine = vbCr
                 Try
                     Port.Open()
                     Port.DiscardInBuffer()
@@ -78,8 +78,6 @@ Public Class ShSerialComm
                 If ReadPos = 0 Then Port.Write(SendData, 0, SendData.Length)
                 ' Gives the device 100 ms to answer before reading.
                 Threading.Thread.Sleep(100)
-                Port.ReadTimeout = 0 '読み込みに関するタイムアウトを設定
-                ShortWait = 0
                 ShortWait = 500
                 Port.ReadTimeout = ShortWait   '読み込みに関するタイムアウトを設定
                 ' ReadPos + StringLen must not exceed the 101-byte buffer. Otherwise Read throws,

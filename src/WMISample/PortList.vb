@@ -12,7 +12,7 @@ Class PortList
         sPorts = SerialPort.GetPortNames()
 
         For Each sPort In sPorts
-            GarmeLix.sData(i) = sPort.ToString
+            GarmeLix.sData(i) = sPort
             My.Forms.GarmeLix.Combo_Port.Items.Add(GarmeLix.sData(i))
             ' With no ports, iPort is left unchanged.
             GarmeLix.iPort = i
@@ -123,7 +123,7 @@ Class PortList
             Dim entry2 As KeyValuePair(Of Integer, String)
             For Each entry2 In ports
                 ' {0,-2} left-aligns the port number in two columns.
-                System.Console.WriteLine("port = COM{0,-2}, desc = {1}", entry2.Key, entry2.Value, entry2.ToString)
+                System.Console.WriteLine("port = COM{0,-2}, desc = {1}", entry2.Key, entry2.Value)
             Next
 
         Catch e As System.Exception
