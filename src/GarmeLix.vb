@@ -12,7 +12,7 @@ Public Class GarmeLix
     '開始部分
     Dim sWstart As String = Chr(2) & "0"
     '終端部分
-    Dim sWend As String = Chr(3) & Chr(13)
+    Dim sWend As String = Chr(3) & vbCr
     'コマンドデータ(終端より８つを入れる)
 
     'コマンドデータ(8桁)
@@ -237,7 +237,7 @@ Public Class GarmeLix
         '開始
         sWstart = Chr(2) & "00W"
         '終了
-        sWend = Chr(3) & Chr(13)
+        sWend = Chr(3) & vbCr
         Button_Start.Enabled = True
         Button_Close.Enabled = True
         Check_Auto.Enabled = False

@@ -29,7 +29,7 @@ Module LedSupply
             Else
                 Console.Error.WriteLine("1CH {0} {1} / 2CH {2} {3}", LampText(sData(0)), sData.Substring(1, 2), LampText(sData(5)), sData.Substring(6, 2))
             End If
-            Dim bReply As Byte() = Encoding.ASCII.GetBytes(Chr(2) & "0" & sLetter.ToLower() & sData & Chr(3) & Chr(13))
+            Dim bReply As Byte() = Encoding.ASCII.GetBytes(Chr(2) & "0" & sLetter.ToLower() & sData & Chr(3) & vbCr)
             oOut.Write(bReply, 0, bReply.Length)
             oOut.Flush()
         Loop
