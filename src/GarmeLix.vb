@@ -48,7 +48,7 @@ Public Class GarmeLix
     Dim iIndex As Integer
     Dim sIndex As String
     Dim sReadData As String
-    Dim bYds As Boolean
+    Dim bSendEnabled As Boolean
     Dim bOpenLED As Boolean
 
     Dim sSend As String
@@ -339,7 +339,7 @@ Public Class GarmeLix
         iStrlen = sSend.Length
 
         ' Any exception from sending or parsing lands in the empty Catch with bRespons still
-        ' False. Timer1_Tick stops Timer_Start on that result.
+        ' False. Timer_Start_Tick stops Timer_Start on that result.
         Try
             isResult = ComPort.ComByteSend(sSend, sReadData, iComNo, iLen)
 
@@ -473,7 +473,7 @@ GoForRet:
         Timer_Start.Start()
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_Start.Tick
+    Private Sub Timer_Start_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_Start.Tick
         Dim bRes As Boolean
         '調光の出力--------------------------------------------
         If ComPort.Port.IsOpen Then
@@ -484,7 +484,7 @@ GoForRet:
 
         ''スクロール判定
         If iCom1Ch = 1 Or iCom2Ch = 2 Then
-            If bYds = True Then
+            If bSendEnabled = True Then
                 '最後のスクロール判定によりコマンド送信
                 bRes = SendCom(sSend)
                 If bRes = False Then
@@ -710,7 +710,7 @@ GoForRet:
         '自動でデバイスマネージャーの情報更新
     End Sub
 
-    Private Sub Check_Manual__CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Manual.CheckedChanged
+    Private Sub Check_Manual_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Manual.CheckedChanged
         bManual = True
         Combo_Port.Text = "ポート検索中"
         Check_Auto.Checked = False
@@ -729,12 +729,12 @@ GoForRet:
         If Radio_on1.Checked = True Then
             Numeric_1CH.Enabled = True
             Track_1CH.Enabled = True
-            bYds = True
+            bSendEnabled = True
         ElseIf Radio_on1.Checked <> True Then
             Numeric_1CH.Enabled = False
         End If
 
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom1Ch = 1
         End If
     End Sub
@@ -744,11 +744,11 @@ GoForRet:
         If Radio_on2.Checked = True Then
             Numeric_2CH.Enabled = True
             Track_2CH.Enabled = True
-            bYds = True
+            bSendEnabled = True
         ElseIf Radio_on2.Checked <> True Then
             Numeric_2CH.Enabled = False
         End If
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom2Ch = 2
         End If
     End Sub
@@ -759,7 +759,7 @@ GoForRet:
         iLight1 = Numeric_1CH.Value
         'LEDバーに数値表示
         Track_1CH.Value = iLight1
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom1Ch = 1
         End If
     End Sub
@@ -769,7 +769,7 @@ GoForRet:
         iLight1 = Numeric_1CH.Value
         'LEDバーに数値表示
         Track_1CH.Value = iLight1
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom1Ch = 1
         End If
     End Sub
@@ -780,7 +780,7 @@ GoForRet:
         'LEDバーに数値表示
         Track_2CH.Value = iLight2
 
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom2Ch = 2
         End If
     End Sub
@@ -791,19 +791,19 @@ GoForRet:
         'LEDバーに数値表示
         Track_2CH.Value = iLight2
 
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom2Ch = 2
         End If
     End Sub
     '---バーの読み込み--------------------------------------------
     '1CH
     Public Sub Track_ch1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Track_1CH.Scroll
-        bYds = True
+        bSendEnabled = True
         'LEDバーに数値取込み
         iLight1 = Track_1CH.Value
         'LEDバーに数値表示
         Numeric_1CH.Value = iLight1
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom1Ch = 1
         End If
     End Sub
@@ -811,40 +811,40 @@ GoForRet:
     'LEDバーの数値変更後イベント
     Public Sub Track_ch1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Track_1CH.ValueChanged
         ' bOpenLED is set by port selection or by any Invalidated event. Before that, value
-        ' changes do not set bYds and so queue no send.
+        ' changes do not set bSendEnabled and so queue no send.
         If bOpenLED = True Then
-            bYds = True
+            bSendEnabled = True
         End If
         'LEDバーに数値取込み
         iLight1 = Track_1CH.Value
         'LEDバーに数値表示
         Numeric_1CH.Value = iLight1
 
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom1Ch = 1
         End If
     End Sub
     '2CH
     Public Sub Track_ch2_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Track_2CH.Scroll
-        bYds = True
+        bSendEnabled = True
         'LEDバーに数値取込み
         iLight2 = Track_2CH.Value
         'LEDバーに数値表示
         Numeric_2CH.Value = iLight2
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom2Ch = 2
         End If
     End Sub
     Public Sub Track_ch2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Track_2CH.ValueChanged
         If bOpenLED = True Then
-            bYds = True
+            bSendEnabled = True
         End If
         'LEDバーに数値取込み
         iLight2 = Track_2CH.Value
         'LEDバーに数値表示
         Numeric_2CH.Value = iLight2
 
-        If bYds = True Then
+        If bSendEnabled = True Then
             iCom2Ch = 2
         End If
     End Sub
