@@ -1,4 +1,4 @@
-' One test a job of JOBS.md, through the form as the program joins it.
+' One test for each thing the program does, through the form as the program joins it.
 Public Class JobTests
     Implements IDisposable
     Dim oForm As GarmeLix
@@ -21,7 +21,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job1_StartShowsTheMainWindowWithTheControlsLocked()
+    Public Sub StartShowsTheMainWindowWithTheControlsLocked()
         Dim oMain As GarmeLix = GarreDor._12.My.MyProject.Forms.GarmeLix
         Dim sState As String = Nothing
         AddHandler oMain.Shown, Sub()
@@ -35,14 +35,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job2_AutomaticSearchChoosesTheFtdiPort()
+    Public Sub AutomaticSearchChoosesTheFtdiPort()
         AutoSearch(ShowForm())
         Assert.Equal("COM3(USB Serial Port)", oForm.Combo_Port.SelectedItem)
         Assert.True(oForm.Tool_Debug.Enabled)
     End Sub
 
     <Fact>
-    Public Sub Job3_ManualSearchListsEveryComPort()
+    Public Sub ManualSearchListsEveryComPort()
         ShowForm()
         oForm.Check_Manual.Checked = True
         PumpUntil(Function() oForm.Combo_Port.Text = "ポート検索終了")
@@ -53,7 +53,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job4_StartCommunicationOpensThePortAndSendsBothChannels()
+    Public Sub StartCommunicationOpensThePortAndSendsBothChannels()
         oSupply = PortPeer.Supply()
         AutoSearch(ShowForm())
         oForm.Button_Start.PerformClick()
@@ -68,7 +68,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ChannelChangesAreSentAsWFrames()
+    Public Sub ChannelChangesAreSentAsWFrames()
         oSupply = PortPeer.Supply()
         AutoSearch(ShowForm())
         oForm.Button_Start.PerformClick()
@@ -82,7 +82,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job6_TestModesSweepUpAndDownAndStop()
+    Public Sub TestModesSweepUpAndDownAndStop()
         oSupply = PortPeer.Supply()
         AutoSearch(ShowForm())
         ' Timer_Test keeps the message queue busy, so the test ends each sweep from its Tick.
@@ -104,7 +104,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job7_VersionCheckShowsTheReplyThenWFramesFollow()
+    Public Sub VersionCheckShowsTheReplyThenWFramesFollow()
         oSupply = PortPeer.Supply()
         AutoSearch(ShowForm())
         oForm.Menu_Ver.PerformClick()
@@ -116,7 +116,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job8_CloseSendsAllOffAndEndsTheProgram()
+    Public Sub CloseSendsAllOffAndEndsTheProgram()
         oSupply = PortPeer.Supply()
         Dim oMain As GarmeLix = GarreDor._12.My.MyProject.Forms.GarmeLix
         AddHandler oMain.Shown, Sub()
@@ -132,7 +132,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job9_ListSerialPortsFillsThePortBox()
+    Public Sub ListSerialPortsFillsThePortBox()
         Dim sNames As String() = SerialPort.GetPortNames()
         WMISample.PortList.Main()
         Assert.Equal(sNames, GarreDor._12.My.MyProject.Forms.GarmeLix.Combo_Port.Items.Cast(Of String)().ToArray())

@@ -1,4 +1,4 @@
-' The rules that the jobs rest on.
+' The rules that the program's work rests on.
 Public Class RuleTests
     Public Sub New()
         NewFolder()
